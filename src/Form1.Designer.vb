@@ -101,4 +101,8 @@ Partial Class Form1
     Friend WithEvents Label64 As System.Windows.Forms.Label
     Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents btn_transmit As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
 End Class

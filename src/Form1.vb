@@ -85,6 +85,16 @@ Partial Public Class Form1
 
     End Sub
     Dim new_data As Boolean
+    Dim Comm(31) As Boolean
+    Dim _port As Integer
+    Dim _baud As DBComm.RS232.BaudRates
+    Dim _data As DBComm.RS232.DataSizes
+    Dim _parity As DBComm.RS232.Parities
+    Dim last_event As DBComm.CommEvents
+    Dim verified As Boolean
+
+    Private Declare Function BitBlt Lib "gdi32.dll" (ByVal hdcDest As IntPtr, ByVal nXDest As Integer, ByVal nYDest As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hdcSrc As IntPtr, ByVal nXSrc As Integer, ByVal nYSrc As Integer, ByVal dwRop As Integer) As Boolean
+    Private Const SRCCOPY As Integer = &HCC0020
 
 #End Region
 

@@ -51,7 +51,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Sub Exit_Prog()
+    Private Sub Exit_Prog() Handles MenuExit.Click
 
 
         Me.Close()

@@ -133,8 +133,6 @@ Public Class FormTests
             s.Device(1, "", "<CR>")
             Dim source As Display.Device = s.Device(2)
             Dim f As Form1 = s.Open()
-            f.TabControl1.SelectedTab = f.TabTrig
-            f.ComboBox34.SelectedIndex = 1
             f.CheckBox9.Checked = True
             f.CheckBox21.Checked = True
             f.CheckBox22.Checked = True
@@ -144,8 +142,7 @@ Public Class FormTests
             f.TxtMessage20.Text = "<STX>T"
             f.TxtMessage21.Text = "Match"
             f.RadioButton2.Checked = True
-            f.Btn_trig_connect.PerformClick()
-            Session.PumpUntil(Function() False, 0.5)
+            s.ConnectTrigger()
 
             Assert.Equal("A12.5 kg" & vbCr, s.SendAndWait(source, "12.5 kg", 1, 1))
             Assert.Equal("12.5 kg", f.Label27.Text)
@@ -169,8 +166,6 @@ Public Class FormTests
             s.Device(1)
             Dim source As Display.Device = s.Device(2)
             Dim f As Form1 = s.Open()
-            f.TabControl1.SelectedTab = f.TabTrig
-            f.ComboBox34.SelectedIndex = 1
             f.CheckBox9.Checked = True
             f.CheckBox21.Checked = True
             f.CheckBox22.Checked = True
@@ -179,8 +174,7 @@ Public Class FormTests
             f.TxtMessage20.Text = "T"
             f.RadioButton1.Checked = True
             f.ComboBox38.SelectedIndex = 2
-            f.Btn_trig_connect.PerformClick()
-            Session.PumpUntil(Function() False, 0.5)
+            s.ConnectTrigger()
 
             Assert.Equal("x" & vbLf, s.SendAndWait(source, "x", 1, 1))
             Dim before As String = Format(Now, "h:mm tt").PadLeft(8)
@@ -195,10 +189,7 @@ Public Class FormTests
             s.Device(1)
             Dim source As Display.Device = s.Device(2)
             Dim f As Form1 = s.Open()
-            f.TabControl1.SelectedTab = f.TabTrig
-            f.ComboBox34.SelectedIndex = 1
-            f.Btn_trig_connect.PerformClick()
-            Session.PumpUntil(Function() False, 0.5)
+            s.ConnectTrigger()
             source.Send("<STX>W")
             Assert.True(Session.PumpUntil(Function() f.Label27.Text = "<STX>W"))
             f.Button1.PerformClick()

@@ -37,6 +37,14 @@ Friend Class Session
         Return Form
     End Function
 
+    ''' <summary>Connects the trigger tab to COM2, as the second port, and gives the link time to settle.</summary>
+    Public Sub ConnectTrigger()
+        Form.TabControl1.SelectedTab = Form.TabTrig
+        Form.ComboBox34.SelectedIndex = 1
+        Form.Btn_trig_connect.PerformClick()
+        PumpUntil(Function() False, 0.5)
+    End Sub
+
     ''' <summary>Pumps the form's messages until done or the time runs out.</summary>
     Public Shared Function PumpUntil(ByVal done As Func(Of Boolean), Optional ByVal seconds As Double = 5) As Boolean
         Dim deadline As Date = Now.AddSeconds(seconds)

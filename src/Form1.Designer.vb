@@ -324,10 +324,7 @@ Partial Class Form1
         'TabSwitchM
         '
         Me.TabSwitchM.Text = "Switch Messages"
-        Place(Me.TabSwitchM, 10, 10, 110, Me.Label41, "Answered")
-        Place(Me.TabSwitchM, 130, 10, 50, Me.Label42, "Code 1")
-        Place(Me.TabSwitchM, 190, 10, 50, Me.Label43, "Code 2")
-        Place(Me.TabSwitchM, 250, 10, 450, Me.Label44, "Message")
+        MessageHeader(Me.TabSwitchM, Me.Label41, Me.Label42, Me.Label43, Me.Label44)
         Place(Me.TabSwitchM, 10, 43, 110, Me.Label48, "Switch 1")
         Me.TxtMessage9.ReadOnly = True
         Place(Me.TabSwitchM, 250, 40, 450, Me.TxtMessage9)
@@ -342,10 +339,7 @@ Partial Class Form1
         'TabRotatingM
         '
         Me.TabRotatingM.Text = "Rotating Messages"
-        Place(Me.TabRotatingM, 10, 10, 110, Me.Label49, "Answered")
-        Place(Me.TabRotatingM, 130, 10, 50, Me.Label50, "Code 1")
-        Place(Me.TabRotatingM, 190, 10, 50, Me.Label51, "Code 2")
-        Place(Me.TabRotatingM, 250, 10, 450, Me.Label52, "Message")
+        MessageHeader(Me.TabRotatingM, Me.Label49, Me.Label50, Me.Label51, Me.Label52)
         MessageRow(Me.TabRotatingM, 40, "Rotating 1", Me.CheckBox1, Me.ComboBox10, Me.ComboBox2, Me.TxtMessage1)
         MessageRow(Me.TabRotatingM, 68, "Rotating 2", Me.CheckBox2, Me.ComboBox11, Me.ComboBox3, Me.TxtMessage2)
         MessageRow(Me.TabRotatingM, 96, "Rotating 3", Me.CheckBox3, Me.ComboBox12, Me.ComboBox4, Me.TxtMessage3)
@@ -358,10 +352,7 @@ Partial Class Form1
         'TabOPOut
         '
         Me.TabOPOut.Text = "Output Messages"
-        Place(Me.TabOPOut, 10, 10, 110, Me.Label53, "Answered")
-        Place(Me.TabOPOut, 130, 10, 50, Me.Label54, "Code 1")
-        Place(Me.TabOPOut, 190, 10, 50, Me.Label55, "Code 2")
-        Place(Me.TabOPOut, 250, 10, 450, Me.Label56, "Message")
+        MessageHeader(Me.TabOPOut, Me.Label53, Me.Label54, Me.Label55, Me.Label56)
         MessageRow(Me.TabOPOut, 40, "No data", Me.CheckBox17, Me.ComboBox44, Me.ComboBox47, Me.TxtMessage17)
         MessageRow(Me.TabOPOut, 68, "Under", Me.CheckBox18, Me.ComboBox45, Me.ComboBox48, Me.TxtMessage18)
         MessageRow(Me.TabOPOut, 96, "Over", Me.CheckBox19, Me.ComboBox46, Me.ComboBox49, Me.TxtMessage19)
@@ -481,10 +472,20 @@ Partial Class Form1
     End Sub
 
     ''' <summary>
+    ''' The captions above the message rows, in the rows' columns.
+    ''' </summary>
+    Private Sub MessageHeader(ByVal page As System.Windows.Forms.Control, ByVal answered As System.Windows.Forms.Label, ByVal code1 As System.Windows.Forms.Label, ByVal code2 As System.Windows.Forms.Label, ByVal message As System.Windows.Forms.Label)
+        code1.Text = "Code 1"
+        code2.Text = "Code 2"
+        message.Text = "Message"
+        MessageRow(page, 10, "Answered", answered, code1, code2, message)
+    End Sub
+
+    ''' <summary>
     ''' One message row: the box ticked when the display answers it, its two code lists and its
     ''' text.
     ''' </summary>
-    Private Sub MessageRow(ByVal page As System.Windows.Forms.Control, ByVal y As Integer, ByVal name As String, ByVal answered As System.Windows.Forms.CheckBox, ByVal code1 As System.Windows.Forms.ComboBox, ByVal code2 As System.Windows.Forms.ComboBox, ByVal message As System.Windows.Forms.TextBox)
+    Private Sub MessageRow(ByVal page As System.Windows.Forms.Control, ByVal y As Integer, ByVal name As String, ByVal answered As System.Windows.Forms.Control, ByVal code1 As System.Windows.Forms.Control, ByVal code2 As System.Windows.Forms.Control, ByVal message As System.Windows.Forms.Control)
         Place(page, 10, y, 110, answered, name)
         Place(page, 130, y, 50, code1)
         Place(page, 190, y, 50, code2)

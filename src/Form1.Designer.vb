@@ -327,6 +327,7 @@ Partial Class Form1
         MessageHeader(Me.TabSwitchM, Me.Label41, Me.Label42, Me.Label43, Me.Label44)
         Place(Me.TabSwitchM, 10, 43, 110, Me.Label48, "Switch 1")
         Me.TxtMessage9.ReadOnly = True
+        Me.TxtMessage9.Text = "This Switch setting will cylce through all Rotating Messages"
         Place(Me.TabSwitchM, 250, 40, 450, Me.TxtMessage9)
         MessageRow(Me.TabSwitchM, 68, "Switch 2", Me.CheckBox10, Me.ComboBox18, Me.ComboBox25, Me.TxtMessage10)
         MessageRow(Me.TabSwitchM, 96, "Switch 3", Me.CheckBox11, Me.ComboBox19, Me.ComboBox26, Me.TxtMessage11)

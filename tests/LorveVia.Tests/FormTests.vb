@@ -43,6 +43,7 @@ Public Class FormTests
             Assert.True(f.CheckBox22.Checked)
             Assert.True(f.RadioButton2.Checked)
             Assert.Equal(4, f.ComboBox43.SelectedIndex)
+            Assert.Equal("This Switch setting will cylce through all Rotating Messages", f.TxtMessage9.Text)
             f.Close()
 
             Dim lines() As String = File.ReadAllLines("ComSettings.ini")

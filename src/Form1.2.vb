@@ -285,15 +285,16 @@ Partial Public Class Form1
     End Sub
 
     Private Sub WriteMessage(ByVal message As String)
-        ' InStream keeps growing until it equals the validator and is cleared, so each call shows
-        ' the whole collected text again.
+        ' InStream keeps growing until it ends with the validator and is cleared, so each call
+        ' shows the whole collected text again.
         InStream &= message
         ' NUL characters are removed before the comparison so they cannot stop a match.
         InStream = Replace(InStream, Chr(0), "")
         Dim sValidatorCode As String = DataStream & "*"
         TextBox1.Text += (General.convert_to_ASCII(InStream)) + System.Environment.NewLine
-        ' The match is on the whole collected text: with DataStream "AB", only "AB*" verifies.
-        If (InStream = sValidatorCode) Then
+        ' The collected text must end with the frame and "*": with DataStream "AB", "AB*" and
+        ' "xAB*" verify, "AB" and "AB*x" don't.
+        If (InStream.EndsWith(sValidatorCode, StringComparison.Ordinal)) Then
             InStream = ""
             verified = True
             TextBox1.Text += "VERIFIED STREAM" & vbNewLine

@@ -70,11 +70,13 @@ Partial Public Class Form1
         Dim frm_hdc As IntPtr = x.GetHdc
         Dim g_hdc As IntPtr = g.GetHdc
         ' BitBlt works on raw HDCs. While an HDC is held, its Graphics can't be used, so both are
-        ' released before the bitmap is returned.
+        ' released, and both Graphics disposed, before the bitmap is returned.
         BitBlt(frm_hdc, 0, 0, Me.ClientSize.Width, Me.ClientSize.Height,
         g_hdc, 0, 0, SRCCOPY)
         g.ReleaseHdc(g_hdc)
         x.ReleaseHdc(frm_hdc)
+        g.Dispose()
+        x.Dispose()
         Return frm_image
     End Function
 
@@ -93,7 +95,14 @@ Partial Public Class Form1
         Refresh()
         ' address and endchar are fixed by set_start_end before the port opens, so every frame in
         ' this run uses the same framing.
-        Open_Port()
+        Try
+            Open_Port()
+        Catch ex As Exception
+            MessageBox.Show("Unable to open comm port")
+            Close_Port()
+            Btn_Auto_Detect.Enabled = True
+            Exit Sub
+        End Try
 
         'PUSH TRANSMIT DIRECT FROM PUSH BUTTONS
         TX_S_Mes1() : Pause(2) 'read BP1
@@ -145,10 +154,15 @@ Partial Public Class Form1
         btn_transmit.Enabled = False
         ' The timer runs only when CheckBox9 is ticked, and the box is locked until disconnect.
         If CheckBox9.Checked = True Then Timer1.Enabled = True
-        Open_Port2()
-        ' The first port is opened only when it differs from the second, so one port is never
-        ' opened twice.
-        If _rs232_2.CommPort <> _rs232.CommPort Then Open_Port()
+        Try
+            Open_Port2()
+            ' The first port is opened only when it differs from the second, so one port is never
+            ' opened twice.
+            If _rs232_2.CommPort <> _rs232.CommPort Then Open_Port()
+        Catch ex As Exception
+            MessageBox.Show("Unable to open comm port")
+            Btn_Trig_disconnect_Click(sender, e)
+        End Try
 
     End Sub
 
@@ -183,7 +197,12 @@ Partial Public Class Form1
         For i = 0 To 7
             ComboBox32.SelectedIndex = i
             TextBox1.Text &= "trying: " & CStr(ComboBox32.SelectedItem)
-            Open_Port()
+            Try
+                Open_Port()
+            Catch ex As Exception
+                MessageBox.Show("Unable to open comm port")
+                Exit Sub
+            End Try
 
             Btn_trig_connect.Enabled = False
             btn_transmit.Enabled = False
@@ -214,7 +233,12 @@ Partial Public Class Form1
 
             ComboBox32.SelectedIndex = i
             TextBox1.Text &= "trying: " & CStr(ComboBox32.SelectedItem) & " with address and end character"
-            Open_Port()
+            Try
+                Open_Port()
+            Catch ex As Exception
+                MessageBox.Show("Unable to open comm port")
+                Exit Sub
+            End Try
 
             Btn_trig_connect.Enabled = False
             btn_transmit.Enabled = False
@@ -266,8 +290,9 @@ Partial Public Class Form1
         ' early if an answer arrives.
         Pause(1)
         Try
-            Dim bm As Bitmap = GetFormImage()
-            bm.Save(name)
+            Using bm As Bitmap = GetFormImage()
+                bm.Save(name)
+            End Using
         Catch ex As Exception
             ' Any failure, in the capture or in the save, shows this message. The beep always
             ' sounds.
@@ -384,13 +409,13 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes1()
         InStream = address
-        ' Substring(0, 1) throws on empty combo text. That happens before the Try, so the write
-        ' error message doesn't cover it. Triggered slots 1 to 8 use '8' through '?', the
+        ' Substring(0, 1) throws on empty combo text. That happens inside the Try, so nothing is
+        ' sent and the write error message is shown. Triggered slots 1 to 8 use '8' through '?', the
         ' characters that follow the stored slots' '0' to '7'.
-        DataStream = address & "VALVINOR<ESC>8" & ComboBox10.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox2.SelectedItem).Substring(0, 1) & TxtMessage1.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>8" & ComboBox10.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox2.SelectedItem).Substring(0, 1) & TxtMessage1.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -400,10 +425,10 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes2()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>9" & ComboBox11.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox3.SelectedItem).Substring(0, 1) & TxtMessage2.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>9" & ComboBox11.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox3.SelectedItem).Substring(0, 1) & TxtMessage2.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -413,10 +438,10 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes3()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>:" & ComboBox12.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox4.SelectedItem).Substring(0, 1) & TxtMessage3.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>:" & ComboBox12.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox4.SelectedItem).Substring(0, 1) & TxtMessage3.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -426,10 +451,10 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes4()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>;" & ComboBox13.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox5.SelectedItem).Substring(0, 1) & TxtMessage4.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>;" & ComboBox13.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox5.SelectedItem).Substring(0, 1) & TxtMessage4.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -439,10 +464,10 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes5()
         InStream = address
-        DataStream = address & "VALVINOR<ESC><" & ComboBox14.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox6.SelectedItem).Substring(0, 1) & TxtMessage5.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC><" & ComboBox14.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox6.SelectedItem).Substring(0, 1) & TxtMessage5.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -452,10 +477,10 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes6()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>=" & ComboBox15.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox7.SelectedItem).Substring(0, 1) & TxtMessage6.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>=" & ComboBox15.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox7.SelectedItem).Substring(0, 1) & TxtMessage6.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -465,10 +490,10 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes7()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>>" & ComboBox16.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox8.SelectedItem).Substring(0, 1) & TxtMessage7.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>>" & ComboBox16.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox8.SelectedItem).Substring(0, 1) & TxtMessage7.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -478,10 +503,10 @@ Partial Public Class Form1
 
     Private Sub TX_R_Mes8()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>?" & ComboBox17.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox9.SelectedItem).Substring(0, 1) & TxtMessage8.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>?" & ComboBox17.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox9.SelectedItem).Substring(0, 1) & TxtMessage8.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -491,10 +516,10 @@ Partial Public Class Form1
 
     Private Sub TX_S_Mes2()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>1" & ComboBox18.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox25.SelectedItem).Substring(0, 1) & TxtMessage10.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>1" & ComboBox18.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox25.SelectedItem).Substring(0, 1) & TxtMessage10.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -504,10 +529,10 @@ Partial Public Class Form1
 
     Private Sub TX_S_Mes3()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>2" & ComboBox19.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox26.SelectedItem).Substring(0, 1) & TxtMessage11.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>2" & ComboBox19.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox26.SelectedItem).Substring(0, 1) & TxtMessage11.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -517,10 +542,10 @@ Partial Public Class Form1
 
     Private Sub TX_S_Mes4()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>3" & ComboBox20.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox27.SelectedItem).Substring(0, 1) & TxtMessage12.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>3" & ComboBox20.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox27.SelectedItem).Substring(0, 1) & TxtMessage12.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -530,10 +555,10 @@ Partial Public Class Form1
 
     Private Sub TX_S_Mes5()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>4" & ComboBox21.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox28.SelectedItem).Substring(0, 1) & TxtMessage13.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>4" & ComboBox21.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox28.SelectedItem).Substring(0, 1) & TxtMessage13.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -543,10 +568,10 @@ Partial Public Class Form1
 
     Private Sub TX_S_Mes6()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>5" & ComboBox22.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox29.SelectedItem).Substring(0, 1) & TxtMessage14.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>5" & ComboBox22.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox29.SelectedItem).Substring(0, 1) & TxtMessage14.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception
@@ -556,10 +581,10 @@ Partial Public Class Form1
 
     Private Sub TX_S_Mes7()
         InStream = address
-        DataStream = address & "VALVINOR<ESC>6" & ComboBox23.Text.Substring(0, 1)
-        DataStream = DataStream & CStr(ComboBox30.SelectedItem).Substring(0, 1) & TxtMessage15.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR<ESC>6" & ComboBox23.Text.Substring(0, 1)
+            DataStream = DataStream & CStr(ComboBox30.SelectedItem).Substring(0, 1) & TxtMessage15.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then _rs232.Output(Encoding.ASCII.GetBytes(DataStream))
             Label68.Text = convert_to_ASCII(DataStream)
         Catch ex As Exception

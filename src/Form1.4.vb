@@ -16,15 +16,13 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub TX_S_Mes8()
         InStream = address
-        ' The combo text must not be empty or Substring(0, 1) throws; this runs outside the Try,
-        ' so no comm-port message is shown for it.
-        DataStream = address & "VALVINOR" & "<ESC>" & "7" & ComboBox24.Text.Substring(0, 1)
-        ' SelectedItem is Nothing when no item is picked, so this line fails before anything is
-        ' sent.
-        DataStream = DataStream & CType(ComboBox31.SelectedItem, String).Substring(0, 1) & TxtMessage16.Text & endchar
-        ' The conversion runs over the whole string, the entered text included.
-        DataStream = convert_from_ASCII(DataStream)
+        ' The frame is built inside the Try: an empty combo text makes Substring(0, 1) throw, and
+        ' an unpicked item is Nothing, so nothing is sent and the comm-port message is shown.
         Try
+            DataStream = address & "VALVINOR" & "<ESC>" & "7" & ComboBox24.Text.Substring(0, 1)
+            DataStream = DataStream & CType(ComboBox31.SelectedItem, String).Substring(0, 1) & TxtMessage16.Text & endchar
+            ' The conversion runs over the whole string, the entered text included.
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then
                 ' Encoding.ASCII turns every character above 127 into "?", so only 7-bit
                 ' characters reach the port unchanged.
@@ -41,10 +39,10 @@ Partial Public Class Form1
     End Sub
     Private Sub TX_NoData()
         InStream = address
-        DataStream = address & "VALVINOR" & "<ESC>" & "-" & ComboBox44.Text.Substring(0, 1)
-        DataStream = DataStream & CType(ComboBox47.SelectedItem, String).Substring(0, 1) & TxtMessage17.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR" & "<ESC>" & "-" & ComboBox44.Text.Substring(0, 1)
+            DataStream = DataStream & CType(ComboBox47.SelectedItem, String).Substring(0, 1) & TxtMessage17.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then
                 _rs232.Output(System.Text.Encoding.ASCII.GetBytes(DataStream))
             End If
@@ -57,10 +55,10 @@ Partial Public Class Form1
     Private Sub TX_Min()
 
         InStream = address
-        DataStream = address & "VALVINOR" & "<ESC>" & "." & ComboBox45.Text.Substring(0, 1)
-        DataStream = DataStream & CType(ComboBox48.SelectedItem, String).Substring(0, 1) & TxtMessage18.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR" & "<ESC>" & "." & ComboBox45.Text.Substring(0, 1)
+            DataStream = DataStream & CType(ComboBox48.SelectedItem, String).Substring(0, 1) & TxtMessage18.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then
                 _rs232.Output(System.Text.Encoding.ASCII.GetBytes(DataStream))
             End If
@@ -71,10 +69,10 @@ Partial Public Class Form1
     End Sub
     Private Sub TX_Max()
         InStream = address
-        DataStream = address & "VALVINOR" & "<ESC>" & "/" & ComboBox46.Text.Substring(0, 1)
-        DataStream = DataStream & CType(ComboBox49.SelectedItem, String).Substring(0, 1) & TxtMessage19.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR" & "<ESC>" & "/" & ComboBox46.Text.Substring(0, 1)
+            DataStream = DataStream & CType(ComboBox49.SelectedItem, String).Substring(0, 1) & TxtMessage19.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then
                 _rs232.Output(System.Text.Encoding.ASCII.GetBytes(DataStream))
             End If
@@ -86,10 +84,10 @@ Partial Public Class Form1
     End Sub
     Private Sub TX_Mon1()
         InStream = address
-        DataStream = address & "VALVINOR" & "<ESC>" & "J" & ComboBox37.Text.Substring(0, 1)
-        DataStream = DataStream & CType(ComboBox40.SelectedItem, String).Substring(0, 1) & TextBox4.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR" & "<ESC>" & "J" & ComboBox37.Text.Substring(0, 1)
+            DataStream = DataStream & CType(ComboBox40.SelectedItem, String).Substring(0, 1) & TextBox4.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then
                 _rs232.Output(System.Text.Encoding.ASCII.GetBytes(DataStream))
             End If
@@ -101,10 +99,10 @@ Partial Public Class Form1
     End Sub
     Private Sub TX_Mon2()
         InStream = address
-        DataStream = address & "VALVINOR" & "<ESC>" & "K" & ComboBox39.Text.Substring(0, 1)
-        DataStream = DataStream & CType(ComboBox41.SelectedItem, String).Substring(0, 1) & TextBox5.Text & endchar
-        DataStream = convert_from_ASCII(DataStream)
         Try
+            DataStream = address & "VALVINOR" & "<ESC>" & "K" & ComboBox39.Text.Substring(0, 1)
+            DataStream = DataStream & CType(ComboBox41.SelectedItem, String).Substring(0, 1) & TextBox5.Text & endchar
+            DataStream = convert_from_ASCII(DataStream)
             If DataStream <> "" Then
                 _rs232.Output(System.Text.Encoding.ASCII.GetBytes(DataStream))
             End If

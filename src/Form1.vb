@@ -254,7 +254,7 @@ Partial Public Class Form1
 
         Catch ex As Exception
             'set default values
-            ComboBox1.SelectedIndex = 0
+            If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
             ComboBox2.SelectedIndex = 0
             ComboBox3.SelectedIndex = 0
             ComboBox4.SelectedIndex = 0
@@ -285,7 +285,7 @@ Partial Public Class Form1
             ComboBox29.SelectedIndex = 0
             ComboBox30.SelectedIndex = 0
             ComboBox31.SelectedIndex = 0
-            ComboBox34.SelectedIndex = 0
+            If ComboBox34.Items.Count > 0 Then ComboBox34.SelectedIndex = 0
             ' Unlike its neighbours this default is index 2, so ComboBox35 must have at least
             ' three items.
             ComboBox35.SelectedIndex = 2

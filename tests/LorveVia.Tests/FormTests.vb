@@ -6,7 +6,7 @@ Public Class FormTests
     Private Const Esc As Char = ChrW(27)
 
     <Fact>
-    Public Sub Start_FillsBothPortListsAndTakesTheDefaults()
+    Public Sub Start_FillsBothPortListsAndTakesTheDefaults_AndWithNoPortTheJobsSayTheyCannotOpenIt()
         Using s As New Session
             s.Device(1) : s.Device(3)
             Dim f As Form1 = s.Open()
@@ -17,6 +17,19 @@ Public Class FormTests
             Assert.Equal("Welcome!", f.TxtMessage1.Text)
             Assert.Equal("00100000", f.Txt_max_val.Text)
             Assert.True(f.RadioButton3.Checked)
+        End Using
+        Using s As New Session
+            Dim f As Form1 = s.Open()
+            Assert.Empty(f.ComboBox1.Items)
+            Assert.Equal("Welcome!", f.TxtMessage1.Text)
+            s.DismissMessages()
+            f.btn_transmit.PerformClick()
+            f.Btn_Auto_Detect.PerformClick()
+            f.TabControl1.SelectedTab = f.TabTrig
+            f.Btn_trig_connect.PerformClick()
+            Assert.Equal(3, s.Messages)
+            Assert.True(f.Btn_trig_connect.Enabled AndAlso f.btn_transmit.Enabled AndAlso f.Btn_Auto_Detect.Enabled)
+            Assert.True(f.CheckBox9.Enabled)
         End Using
     End Sub
 
@@ -87,6 +100,22 @@ Public Class FormTests
             Assert.Equal("A", f.TextBox2.Text)
             Assert.Equal("<CR>", f.TextBox3.Text)
             Assert.True(f.btn_transmit.Enabled)
+        End Using
+        ' With an address each answer follows the seeded address; a frame whose list has no
+        ' pick is reported, not sent, and the run goes on.
+        Using s As New Session
+            s.Device(1, "A")
+            Dim f As Form1 = s.Open()
+            f.TextBox2.Text = "A"
+            f.ComboBox10.SelectedIndex = -1
+            f.ComboBox31.SelectedIndex = -1
+            s.DismissMessages()
+            f.btn_transmit.PerformClick()
+            Assert.Equal(20, s.Frames(1).Count)
+            Assert.Equal(2, s.Messages)
+            Assert.False(f.CheckBox1.Checked Or f.CheckBox16.Checked)
+            Assert.True(f.CheckBox2.Checked And f.CheckBox15.Checked And f.CheckBox20.Checked)
+            Assert.True(f.btn_transmit.Enabled And f.ComboBox1.Enabled)
         End Using
     End Sub
 

@@ -13,6 +13,9 @@ Friend Class Session
     ''' <summary>The frames each device received, by its COM number.</summary>
     Public ReadOnly Frames As New Dictionary(Of Integer, ConcurrentQueue(Of String))
     Public Form As Form1
+    ''' <summary>How many message boxes DismissMessages has closed.</summary>
+    Public Messages As Integer
+    Private ReadOnly _closer As New System.Windows.Forms.Timer With {.Interval = 50}
 
     Public Sub New()
         Directory.CreateDirectory(_folder)
@@ -45,6 +48,16 @@ Friend Class Session
         PumpUntil(Function() False, 0.5)
     End Sub
 
+    ''' <summary>From now on closes each message box the form shows, as a user clicking OK does.</summary>
+    Public Sub DismissMessages()
+        AddHandler _closer.Tick, Sub()
+                                     For Each shown As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                         If shown IsNot Form Then shown.Close() : Messages += 1
+                                     Next
+                                 End Sub
+        _closer.Start()
+    End Sub
+
     ''' <summary>Pumps the form's messages until done or the time runs out.</summary>
     Public Shared Function PumpUntil(ByVal done As Func(Of Boolean), Optional ByVal seconds As Double = 5) As Boolean
         Dim deadline As Date = Now.AddSeconds(seconds)
@@ -63,6 +76,7 @@ Friend Class Session
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        _closer.Dispose()
         If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Form.Close()
         For Each started As Display.Device In _devices
             started.Stop()

@@ -10,15 +10,12 @@ Partial Public Class Form1
 
 
     ''' <summary>
-    ''' Waits about x seconds while pumping window messages, so the serial receive handler can run
-    ''' and set verified. Returns True as soon as verified is set, and clears it so a later wait
-    ''' can't see the same answer twice. Returns False when the time runs out.
+    ''' Waits about the given seconds while pumping window messages, so the serial receive handler
+    ''' can run and set verified. Returns True as soon as verified is set, and clears it so a later
+    ''' wait can't see the same answer twice. Returns False when the time runs out.
     ''' </summary>
-    Public Function Pause(ByVal x As Double) As Boolean
-        Dim time As New DateTime
-        Dim start As DateTime = Now
-        start.AddSeconds(1.1574074074074073E-05)
-        time = Now.AddSeconds(1.1574074074074073E-05).AddSeconds(x)
+    Public Function Pause(ByVal seconds As Double) As Boolean
+        Dim time As DateTime = Now.AddSeconds(seconds)
 
         Do While Now <= time
             Application.DoEvents()
@@ -66,17 +63,17 @@ Partial Public Class Form1
     Private Function GetFormImage() As Bitmap
         Dim g As Graphics = Me.CreateGraphics
         Dim frm_image As New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height, g)
-        Dim x As Graphics = Graphics.FromImage(frm_image)
-        Dim frm_hdc As IntPtr = x.GetHdc
+        Dim frm_g As Graphics = Graphics.FromImage(frm_image)
+        Dim frm_hdc As IntPtr = frm_g.GetHdc
         Dim g_hdc As IntPtr = g.GetHdc
         ' BitBlt works on raw HDCs. While an HDC is held, its Graphics can't be used, so both are
         ' released, and both Graphics disposed, before the bitmap is returned.
         BitBlt(frm_hdc, 0, 0, Me.ClientSize.Width, Me.ClientSize.Height,
         g_hdc, 0, 0, SRCCOPY)
         g.ReleaseHdc(g_hdc)
-        x.ReleaseHdc(frm_hdc)
+        frm_g.ReleaseHdc(frm_hdc)
         g.Dispose()
-        x.Dispose()
+        frm_g.Dispose()
         Return frm_image
     End Function
 

@@ -319,7 +319,7 @@ Partial Public Class Form1
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        Dim ddd As String = ""
+        Dim outData As String = ""
         If (new_data = True) Then
             ' The trigger needs the latest chunk to equal TxtMessage20 exactly; any other chunk is
             ' forwarded as data.
@@ -328,71 +328,71 @@ Partial Public Class Form1
                 ' TRIGGER SIGNAL RECEIVED
 
                 If (TextBox12.Text <> "" And CheckBox23.Checked = True) Then
-                    ddd += General.convert_from_ASCII(TextBox12.Text)
+                    outData += General.convert_from_ASCII(TextBox12.Text)
                 End If
 
                 If (RadioButton1.Checked = True) Then  'CURRENT TIME
                     If (ComboBox38.SelectedIndex = 2) Then ' ADD 2 SPACES
-                        ddd = ddd & "  "
+                        outData = outData & "  "
                     ElseIf (ComboBox38.SelectedIndex = 3) Then ' ADD 4 SPACES
-                        ddd = ddd & "    "
+                        outData = outData & "    "
                     End If
                     ' The time is padded to 8 characters: 9:05 AM becomes " 9:05 AM", and 12:30 PM
                     ' stays 8 characters with no padding.
-                    ddd = ddd & Format(DateTime.Now, "h:mm tt").PadLeft(8)
+                    outData = outData & Format(DateTime.Now, "h:mm tt").PadLeft(8)
                 End If
 
 
                 If (RadioButton2.Checked = True) Then ' CUSTOM MESSAGE
-                    ddd += General.convert_from_ASCII(TxtMessage21.Text)
+                    outData += General.convert_from_ASCII(TxtMessage21.Text)
                 End If
 
                 If (CheckBox24.Checked = True) Then
                     ' An empty line-ending box falls back to a single line feed.
                     If TextBox10.Text = "" Then
-                        ddd += Chr(10)
+                        outData += Chr(10)
                     Else
-                        ddd += General.convert_from_ASCII(TextBox10.Text)
+                        outData += General.convert_from_ASCII(TextBox10.Text)
                     End If
                 End If
 
                 If (RadioButton3.Checked = True) Then  ' LAST RECEIVED
                     ' This clears everything built above, including prefix and time, so nothing is
                     ' sent for a trigger.
-                    ddd = ""
+                    outData = ""
                 End If
             Else
                 ' BAR DTA RECEIVED
 
                 If (TextBox12.Text <> "" And CheckBox21.Checked = True) Then
-                    ddd += General.convert_from_ASCII(TextBox12.Text)
+                    outData += General.convert_from_ASCII(TextBox12.Text)
                 End If
 
-                ddd += General.convert_from_ASCII(Label27.Text)
+                outData += General.convert_from_ASCII(Label27.Text)
 
                 If (CheckBox22.Checked = True) Then
                     If TextBox10.Text = "" Then
-                        ddd += Chr(10)
+                        outData += Chr(10)
                     Else
-                        ddd += General.convert_from_ASCII(TextBox10.Text)
+                        outData += General.convert_from_ASCII(TextBox10.Text)
                     End If
                 End If
 
             End If
-            Label68.Text = General.convert_to_ASCII(ddd)
+            Label68.Text = General.convert_to_ASCII(outData)
             Try
 
                 ' When both ports have the same number, output goes through _rs232_2; otherwise it
                 ' goes through _rs232.
                 If (_rs232_2.CommPort = _rs232.CommPort) Then
-                    If (ddd <> "") Then
+                    If (outData <> "") Then
                         ' Encoding.ASCII turns any character above 127 into "?".
-                        _rs232_2.Output(Encoding.ASCII.GetBytes(ddd))
+                        _rs232_2.Output(Encoding.ASCII.GetBytes(outData))
                     End If
-                ElseIf (ddd <> "") Then
-                    _rs232.Output(Encoding.ASCII.GetBytes(ddd))
+                ElseIf (outData <> "") Then
+                    _rs232.Output(Encoding.ASCII.GetBytes(outData))
                 End If
-                ' An empty ddd is not sent but still counts as handled.
+                ' An empty outData is not sent but still counts as handled.
                 new_data = False
             Catch ex As Exception
                 MessageBox.Show("Unable to write to comm port")

@@ -302,12 +302,12 @@ Partial Public Class Form1
 
 
     Private Sub Txt_Min_Val_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Txt_Min_Val.KeyPress
-        ' Only digits, backspace (8) and '.' (46) are accepted from the keyboard.
+        ' Only digits, backspace and '.' are accepted from the keyboard.
         If (Asc(e.KeyChar) < Asc("0") Or Asc(e.KeyChar) > Asc("9")) Then
             e.Handled = True
         End If
-        If (Asc(e.KeyChar) = 8) Then e.Handled = False
-        If (Asc(e.KeyChar) = 46) Then e.Handled = False
+        If (e.KeyChar = ControlChars.Back) Then e.Handled = False
+        If (e.KeyChar = "."c) Then e.Handled = False
 
     End Sub
 
@@ -315,8 +315,8 @@ Partial Public Class Form1
         If (Asc(e.KeyChar) < Asc("0") Or Asc(e.KeyChar) > Asc("9")) Then
             e.Handled = True
         End If
-        If (Asc(e.KeyChar) = 8) Then e.Handled = False
-        If (Asc(e.KeyChar) = 46) Then e.Handled = False
+        If (e.KeyChar = ControlChars.Back) Then e.Handled = False
+        If (e.KeyChar = "."c) Then e.Handled = False
 
     End Sub
 
@@ -348,19 +348,19 @@ Partial Public Class Form1
         If TextBox10.Text <> "" Then
             ' Each text field is sent as its first converted character plus 32. An empty box is
             ' sent as a space.
-            newEnd = CStr(Chr(Asc(convert_from_ASCII(TextBox10.Text)) + 32))
+            newEnd = Chr(Asc(convert_from_ASCII(TextBox10.Text)) + 32)
             newEnd = newEnd.Substring(0, 1)
         End If
         If TextBox12.Text <> "" Then
-            newAddress = CStr(Chr(Asc(convert_from_ASCII(TextBox12.Text)) + 32))
+            newAddress = Chr(Asc(convert_from_ASCII(TextBox12.Text)) + 32)
             newAddress = newAddress.Substring(0, 1)
         End If
         If TextBox6.Text <> "" Then
-            option1 = CStr(Chr(Asc(convert_from_ASCII(TextBox6.Text)) + 32))
+            option1 = Chr(Asc(convert_from_ASCII(TextBox6.Text)) + 32)
             option1 = option1.Substring(0, 1)
         End If
         If TextBox7.Text <> "" Then
-            option2 = CStr(Chr(Asc(convert_from_ASCII(TextBox7.Text)) + 32))
+            option2 = Chr(Asc(convert_from_ASCII(TextBox7.Text)) + 32)
             option2 = option2.Substring(0, 1)
         End If
 

@@ -289,7 +289,7 @@ Partial Public Class Form1
         ' shows the whole collected text again.
         InStream &= message
         ' NUL characters are removed before the comparison so they cannot stop a match.
-        InStream = Replace(InStream, Chr(0), "")
+        InStream = Replace(InStream, vbNullChar, "")
         Dim sValidatorCode As String = DataStream & "*"
         TextBox1.Text += (General.convert_to_ASCII(InStream)) + System.Environment.NewLine
         ' The collected text must end with the frame and "*": with DataStream "AB", "AB*" and
@@ -350,7 +350,7 @@ Partial Public Class Form1
                 If (CheckBox24.Checked = True) Then
                     ' An empty line-ending box falls back to a single line feed.
                     If TextBox10.Text = "" Then
-                        outData += Chr(10)
+                        outData += vbLf
                     Else
                         outData += General.convert_from_ASCII(TextBox10.Text)
                     End If
@@ -372,7 +372,7 @@ Partial Public Class Form1
 
                 If (CheckBox22.Checked = True) Then
                     If TextBox10.Text = "" Then
-                        outData += Chr(10)
+                        outData += vbLf
                     Else
                         outData += General.convert_from_ASCII(TextBox10.Text)
                     End If
